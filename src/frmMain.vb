@@ -78,7 +78,7 @@ Public Class frmMain
                 System.Net.ServicePointManager.SecurityProtocol = Net.SecurityProtocolType.Tls12
                 ' This relies on the page text holding the phrase, then a tag whose inner text is
                 ' the address. On any error the result is an empty string.
-                Dim webData As String = wc.DownloadString("https://www.ip-adress.com/")
+                Dim webData As String = wc.DownloadString(ReadIni("Settings", "IpLookupUrl", "https://www.ip-adress.com/", ""))
                 Dim sphrase As String = "Your IP address is:"
                 ' InStr is 1-based and Substring is 0-based, so each 1-based position also serves
                 ' as the 0-based index of the next character. If ">" sits at index 9, InStr gives
@@ -236,7 +236,7 @@ Public Class frmMain
             txtToAddresses.Text = ReadIni("Settings", "txtToAddresses", "", "")
 
         Catch ex As Exception
-            WriteToErrorLog(msModuleName, "SaveProgramSettings", ex.Message, Erl)
+            WriteToErrorLog(msModuleName, "LoadProgramSettings", ex.Message, Erl)
         End Try
 
         Return bReturn

@@ -89,7 +89,7 @@ Public Module modCommon
     ''' </summary>
     Private Function CreateAes() As Security.Cryptography.Aes
         Dim oAes As Security.Cryptography.Aes = Security.Cryptography.Aes.Create()
-        Using oDerive As New Security.Cryptography.Rfc2898DeriveBytes(msModuleName, Text.Encoding.UTF8.GetBytes("ExtIpCheck.ini"), 1000)
+        Using oDerive As New Security.Cryptography.Rfc2898DeriveBytes("ExtIpCheck settings", Text.Encoding.UTF8.GetBytes("ExtIpCheck.ini"), 1000)
             oAes.Key = oDerive.GetBytes(32)
         End Using
         Return oAes

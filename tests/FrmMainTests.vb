@@ -60,6 +60,17 @@ Public Class FrmMainTests
         GetType(Control).GetMethod(sMethod, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(mfrmMain.Label29, {oArgs})
     End Sub
 
+    Private Sub FillAndSaveSettings(f As frmMain)
+        f.txtSiteName.Text = "Head Office"
+        f.txtSmtpServer.Text = "mail.site.example"
+        f.txtSmtpPort.Text = "2525"
+        f.txtSmtpUser.Text = "mailer"
+        f.txtSmtpPassword.Text = "Sw0rdfish!"
+        f.txtFromAddress.Text = "from@site.example"
+        f.txtToAddresses.Text = "a@site.example;b@site.example"
+        f.cmdSaveSettings.PerformClick()
+    End Sub
+
     <Fact>
     Public Sub Start_WithoutSettingsFile_ShowsDefaultsAndCountsDown()
         Dim f As frmMain = OpenMain()
@@ -73,14 +84,7 @@ Public Class FrmMainTests
     <Fact>
     Public Sub SaveSettings_WritesEachKeyAndNeverThePlainPassword()
         Dim f As frmMain = OpenMain()
-        f.txtSiteName.Text = "Head Office"
-        f.txtSmtpServer.Text = "mail.site.example"
-        f.txtSmtpPort.Text = "2525"
-        f.txtSmtpUser.Text = "mailer"
-        f.txtSmtpPassword.Text = "Sw0rdfish!"
-        f.txtFromAddress.Text = "from@site.example"
-        f.txtToAddresses.Text = "a@site.example;b@site.example"
-        f.cmdSaveSettings.PerformClick()
+        FillAndSaveSettings(f)
         Dim sIni As String = IO.File.ReadAllText(msIniFile)
         Assert.StartsWith("[Settings]", sIni)
         For Each sLine As String In {"SiteName=Head Office", "Interval=300", "txtSmtpServer=mail.site.example", "txtSmtpPort=2525",
@@ -94,20 +98,13 @@ Public Class FrmMainTests
     <Fact>
     Public Sub LoadSettings_ReadsBackEveryFieldAndDecryptsThePassword()
         Dim f As frmMain = OpenMain()
-        f.txtSiteName.Text = "Head Office"
         f.txtInterval.Text = "60"
-        f.txtSmtpServer.Text = "mail.site.example"
-        f.txtSmtpPort.Text = "2525"
-        f.txtSmtpUser.Text = "mailer"
-        f.txtSmtpPassword.Text = "Sw0rdfish!"
-        f.txtFromAddress.Text = "from@site.example"
-        f.txtToAddresses.Text = "a@site.example"
-        f.cmdSaveSettings.PerformClick()
+        FillAndSaveSettings(f)
         For Each oBox As TextBox In {f.txtSiteName, f.txtInterval, f.txtSmtpServer, f.txtSmtpPort, f.txtSmtpUser, f.txtSmtpPassword, f.txtFromAddress, f.txtToAddresses}
             oBox.Text = "changed"
         Next
         f.cmdLoadProgramSettings.PerformClick()
-        Assert.Equal({"Head Office", "60", "mail.site.example", "2525", "mailer", "Sw0rdfish!", "from@site.example", "a@site.example"},
+        Assert.Equal({"Head Office", "60", "mail.site.example", "2525", "mailer", "Sw0rdfish!", "from@site.example", "a@site.example;b@site.example"},
                      {f.txtSiteName.Text, f.txtInterval.Text, f.txtSmtpServer.Text, f.txtSmtpPort.Text, f.txtSmtpUser.Text, f.txtSmtpPassword.Text, f.txtFromAddress.Text, f.txtToAddresses.Text})
     End Sub
 

@@ -98,7 +98,10 @@ Public Class frmMain
         Try
             txtLastIP.Text = ReadIni("Settings", "LastIP", "", "")
             txtCurrentIP.Text = GetExternalIP()
-            If txtCurrentIP.Text = txtLastIP.Text Then
+            ' An empty address means the page could not be read. It is not a change.
+            If txtCurrentIP.Text = "" Then
+                SetStatus("Failed to read the external IP @ " & Format(Now, "yyyy-MM-dd HH:mm:ss"))
+            ElseIf txtCurrentIP.Text = txtLastIP.Text Then
                 SetStatus("No Change @ " & Format(Now, "yyyy-MM-dd HH:mm:ss"))
             Else
                 IpChanged()
@@ -180,7 +183,6 @@ Public Class frmMain
         Try
             lblStatus.Text = "Sending Email to " & txtToAddresses.Text
 
-            txtToAddresses.Text &= ";"
             Dim saTo As String() = txtToAddresses.Text.Split({";"c})
 
             Dim sSubject As String = txtSiteName.Text & " IP Address Changed to " & txtCurrentIP.Text
@@ -222,8 +224,8 @@ Public Class frmMain
 
             txtSiteName.Text = ReadIni("Settings", "SiteName", "ENTER Name HERE", "")
             txtLastIP.Text = ReadIni("Settings", "LastIP", "", "")
-            ' The default is "300" when the key is missing.
-            Dim iInterval As Integer = CInt(MakeZeroIfNull(ReadIni("Settings", "Interval", CStr(300), ""), ""))
+            ' The default is "300" when the key is missing, blank or not a number.
+            Dim iInterval As Integer = CInt(MakeZeroIfNull(ReadIni("Settings", "Interval", CStr(300), ""), "300"))
             txtInterval.Text = CStr(iInterval)
             iSeconds = iInterval
 
@@ -280,9 +282,8 @@ Public Class frmMain
                 ' The timer is stopped while the check runs so no tick counts down during it, then
                 ' restarted afterwards.
                 Timer1.Enabled = False
-                ' Non-numeric interval text gives 0 here, so the next tick goes to -1 and a check
-                ' runs every second.
-                iSeconds = CInt(MakeZeroIfNull(txtInterval.Text, ""))
+                ' Blank or non-numeric interval text gives the default of 300 here.
+                iSeconds = CInt(MakeZeroIfNull(txtInterval.Text, "300"))
 
                 GetCurrentIP()
 

@@ -203,6 +203,17 @@ Public Class FrmMainTests
     End Sub
 
     <Fact>
+    Public Sub Get_AddressPageUnreachable_KeepsTheStoredAddressAndSendsNothing()
+        WriteStubSettings("192.0.2.7")
+        WriteIni("Settings", "IpLookupUrl", "http://localhost:1/", msIniFile)
+        Dim f As frmMain = OpenMain()
+        f.cmdGetCurrentIP.PerformClick()
+        Assert.Equal("192.0.2.7", ReadIni("Settings", "LastIP", "", msIniFile))
+        Assert.StartsWith("Failed to read the external IP @ ", f.lblStatus.Text)
+        Assert.Empty(ReadMails())
+    End Sub
+
+    <Fact>
     Public Sub Countdown_ReachingZero_RunsTheCheck()
         WriteStubSettings("127.0.0.1")
         Dim f As frmMain = OpenMain()
@@ -219,7 +230,7 @@ Public Class FrmMainTests
         Dim f As frmMain = OpenMain()
         f.txtCurrentIP.Text = "127.0.0.1"
         f.cmdSendEmail.PerformClick()
-        Assert.Equal("Email sent to one@site.example;two@site.example;", f.lblStatus.Text)
+        Assert.Equal("Email sent to one@site.example;two@site.example", f.lblStatus.Text)
         Dim saMails As String() = ReadMails()
         Assert.Single(saMails)
         Assert.Contains("X-Rcpt-To: one@site.example, two@site.example", saMails(0))
@@ -232,7 +243,7 @@ Public Class FrmMainTests
         WriteStubSettings("192.0.2.7", "wrong-password")
         Dim f As frmMain = OpenMain()
         f.cmdSendEmail.PerformClick()
-        Assert.Equal("Failed to send Email to one@site.example;two@site.example;", f.lblStatus.Text)
+        Assert.Equal("Failed to send Email to one@site.example;two@site.example", f.lblStatus.Text)
         Assert.Contains(vbTab & "modCommon" & vbTab & "SendMyEmail" & vbTab, IO.File.ReadAllText(msLogFile))
         Assert.Empty(ReadMails())
     End Sub

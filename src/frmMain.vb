@@ -195,7 +195,7 @@ Public Class frmMain
             sBody &= "Date & Time:" & vbTab & Format(Now, "yyyy-MM-dd HH:mm:ss") & vbCrLf
             sBody &= vbCrLf
             sBody &= "From Computer:" & vbTab & My.Computer.Name & vbCrLf
-            sBody &= "From User:  " & vbTab & My.User.Name.ToString & vbCrLf
+            sBody &= "From User:  " & vbTab & My.User.Name & vbCrLf
 
 
             If SendMyEmail(txtSmtpServer.Text, CInt(txtSmtpPort.Text), txtSmtpUser.Text, txtSmtpPassword.Text, txtFromAddress.Text, saTo, sSubject, sBody) = True Then
@@ -225,7 +225,7 @@ Public Class frmMain
             txtSiteName.Text = ReadIni("Settings", "SiteName", "ENTER Name HERE", "")
             txtLastIP.Text = ReadIni("Settings", "LastIP", "", "")
             ' The default is "300" when the key is missing, blank or not a number.
-            Dim iInterval As Integer = CInt(MakeZeroIfNull(ReadIni("Settings", "Interval", CStr(300), ""), "300"))
+            Dim iInterval As Integer = CInt(MakeZeroIfNull(ReadIni("Settings", "Interval", "300", ""), "300"))
             txtInterval.Text = CStr(iInterval)
             iSeconds = iInterval
 
